@@ -25,13 +25,16 @@ Public Class frmMain
 
             reader = New StreamReader("URL_log.txt")
 
-            Do
-                ' Inserting each line at the top reverses the log, so the most recently logged
-                ' address is listed first.
-                URLs.Items.Insert(0, reader.ReadLine)
-            Loop Until reader.Peek = -1
+            Try
+                Do Until reader.Peek = -1
+                    ' Inserting each line at the top reverses the log, so the most recently logged
+                    ' address is listed first.
+                    URLs.Items.Insert(0, reader.ReadLine)
+                Loop
 
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
         End If
     End Sub
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
@@ -83,6 +86,8 @@ Public Class frmMain
 
             End If
         Catch ex As System.Net.WebException
+            MessageBox.Show("Invalid url, prefix, or file path. This program does not work on FTP's.", "Error")
+        Catch ex As ArgumentException
             MessageBox.Show("Invalid url, prefix, or file path. This program does not work on FTP's.", "Error")
         Catch ex As FileNotFoundException
             MessageBox.Show("Output file was not found.", "Error")

@@ -111,6 +111,7 @@ Public Class FrmMainTests
     <Test> Public Sub BadAddressShowsErrorAndIsNotLogged()
         Start()
         CollectionAssert.AreEqual({"Error"}, Download(site & "missing", "a.txt"))
+        CollectionAssert.AreEqual({"Error"}, Download("", "a.txt"))
         Assert.IsFalse(File.Exists("URL_log.txt"))
         Assert.AreEqual(0, form.URLs.Items.Count)
         Assert.AreEqual("Meldero Downloads", form.Text)
