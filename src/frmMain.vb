@@ -85,9 +85,7 @@ Public Class frmMain
                 End If
 
             End If
-        Catch ex As System.Net.WebException
-            MessageBox.Show("Invalid url, prefix, or file path. This program does not work on FTP's.", "Error")
-        Catch ex As ArgumentException
+        Catch ex As Exception When TypeOf ex Is System.Net.WebException OrElse TypeOf ex Is ArgumentException
             MessageBox.Show("Invalid url, prefix, or file path. This program does not work on FTP's.", "Error")
         Catch ex As FileNotFoundException
             MessageBox.Show("Output file was not found.", "Error")
