@@ -49,16 +49,16 @@ Public Class frmMain
             filename = txtFileName.Text 'File name on HDD
 
             Dim dialog As DialogResult
-            Dim overwrite__1 As String
+            Dim overwrite As String
             If File.Exists(filename) = True Then
                 dialog = MessageBox.Show("The File: " & filename & " aready exists. Would you like to overwrite it?", "File Exists", MessageBoxButtons.YesNoCancel)
             ElseIf File.Exists(filename) = False Then
-                overwrite__1 = "yes"
+                overwrite = "yes"
             End If
 
-            ' dialog stays DialogResult.None for a new file, and overwrite__1 stays Nothing for an
+            ' dialog stays DialogResult.None for a new file, and overwrite stays Nothing for an
             ' existing one, so only Yes or a new file downloads; No and Cancel both skip.
-            If dialog = Windows.Forms.DialogResult.Yes Or overwrite__1 = "yes" Then
+            If dialog = Windows.Forms.DialogResult.Yes Or overwrite = "yes" Then
                 ' The following line of code downloads the file using the method 
                 ' 'DownloadFile()' of the System.Net.WebClient object. 
                 client.DownloadFile(url, filename)
