@@ -43,7 +43,7 @@ Public Class frmMain
         Try
 
             ' To download an internet file, the URL must be specified in the below code.
-            url = CStr(URLs.Text) 'Download URL
+            url = URLs.Text 'Download URL
 
             ' The file name under which the destination file will be created on disk.
             filename = txtFileName.Text 'File name on HDD
