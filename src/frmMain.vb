@@ -94,9 +94,9 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Despite its name this runs on SizeChanged, keeping the output box sized to the form.
+    ''' Keeps the output box sized to the form.
     ''' </summary>
-    Private Sub Me_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged
+    Private Sub frmMain_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.SizeChanged
         txtOutput.Width = Me.Width - 7
         txtOutput.Height = Me.Height - 87
     End Sub
